@@ -36,6 +36,7 @@ Public Class Form1
         str = str.Replace(Environment.NewLine, "|")
         MyProfileView.myLoad(str)
         MyProfileView.SetDebug(True)
+        Form2.Show()
     End Sub
 
     Private Sub MylTimeLine1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyTimeLine1.Load
@@ -51,7 +52,7 @@ Public Class Form1
         ' A placeholder missing from the template leaves the text unchanged.
         str = str.Replace("{FLYCAMARRAY}", MyTimeLine1.GenXML)
         str = str.Replace("{FLYCAMFOCUSARRAY}", MyTimeLine2.GenXML)
-        pelritoUtils.WriteCompleteFile("e:\rubbish\\DynamicFlyThrough.track", str)
+        pelritoUtils.WriteCompleteFile("e:\rubbish\DynamicFlyThrough.track", str)
 
 
     End Sub

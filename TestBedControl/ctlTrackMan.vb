@@ -1,0 +1,4 @@
+' The TrackMan link panel that Form2 holds.
+Public Class ctlTrackMan
+    Inherits UserControl
+End Class
