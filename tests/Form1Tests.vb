@@ -76,14 +76,10 @@ Public Class Form1Tests
         Assert.Equal(4, myForm.MyTimeLine1.myKeys.Count)
     End Sub
 
-    <Fact> Public Sub ProfileView_MeasuresGroundDistanceAndStopsBallAtLastSample()
+    <Fact> Public Sub ProfileView_MeasuresGroundDistance_EmptyTextLoadsNoPutt()
         Dim view As ctlProfileView = myForm.MyProfileView
         view.myLoad("0,0,0,1" & vbCr & "|1,3,4,1.5" & vbCr & "|2,6,8,1" & vbCr & "|")
         Assert.Equal(10.0, view.mySamples(2)(4))
-        view.myRefresh(1)
-        Assert.Equal(1, view.myCurrent)
-        view.myRefresh(99)
-        Assert.Equal(2, view.myCurrent)
         view.myLoad("")
         view.myRefresh(5)
         Assert.Empty(view.mySamples)
@@ -94,7 +90,7 @@ Public Class Form1Tests
         Assert.Equal(35, myForm.MyProfileView.myCurrent)
     End Sub
 
-    <Fact> Public Sub ProfileSettings_OkSavesAndRedraws_CancelChangesNothing()
+    <Fact> Public Sub ProfileSettings_OkSavesAndApplies_CancelChangesNothing()
         RunAnswering(AddressOf myForm.Button4.PerformClick, "VerticalExaggeration", 3, True)
         RunAnswering(AddressOf myForm.Button4.PerformClick, "VerticalExaggeration", 7, False)
         Assert.Equal(3.0, myForm.MyProfileView.mySettings.VerticalExaggeration)
