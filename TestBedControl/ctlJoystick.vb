@@ -17,10 +17,7 @@ Public Class ctlJoystick
             myDevice = New Device(instance.InstanceGuid)
             Exit For
         Next
-        If myDevice Is Nothing Then
-            Me.Invalidate()
-            Exit Sub
-        End If
+        If myDevice Is Nothing Then Exit Sub
         myDevice.SetDataFormat(DeviceDataFormat.Joystick)
         myDevice.SetCooperativeLevel(Me.ParentForm, CooperativeLevelFlags.Background Or CooperativeLevelFlags.NonExclusive)
         myDevice.Acquire()
