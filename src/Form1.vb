@@ -127,7 +127,10 @@ Public Class Form1
         path.AddArc(New Rectangle(0, Me.Height - cornerRadius, cornerRadius, cornerRadius), 90, 90)
         path.CloseFigure()
         ' The region is fixed to the current size and has to be rebuilt if the form is resized.
+        Dim oldRegion As Region = Me.Region
         Me.Region = New Region(path)
+        If oldRegion IsNot Nothing Then oldRegion.Dispose()
+        path.Dispose()
 
         Me.BackColor = Color.Red
     End Sub
