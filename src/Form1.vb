@@ -117,14 +117,14 @@ Public Class Form1
         Dim path As System.Drawing.Drawing2D.GraphicsPath = New System.Drawing.Drawing2D.GraphicsPath()
         path.StartFigure()
         ' Each arc's rectangle is 28 px across, so the rounded corners have a 14 px radius.
-        Dim cornerRadius As Integer = 28
-        path.AddArc(New Rectangle(0, 0, cornerRadius, cornerRadius), 180, 90)
-        path.AddLine(cornerRadius, 0, Me.Width - cornerRadius, 0)
-        path.AddArc(New Rectangle(Me.Width - cornerRadius, 0, cornerRadius, cornerRadius), -90, 90)
-        path.AddLine(Me.Width, cornerRadius, Me.Width, Me.Height - cornerRadius)
-        path.AddArc(New Rectangle(Me.Width - cornerRadius, Me.Height - cornerRadius, cornerRadius, cornerRadius), 0, 90)
-        path.AddLine(Me.Width - cornerRadius, Me.Height, cornerRadius, Me.Height)
-        path.AddArc(New Rectangle(0, Me.Height - cornerRadius, cornerRadius, cornerRadius), 90, 90)
+        Dim cornerDiameter As Integer = 28
+        path.AddArc(New Rectangle(0, 0, cornerDiameter, cornerDiameter), 180, 90)
+        path.AddLine(cornerDiameter, 0, Me.Width - cornerDiameter, 0)
+        path.AddArc(New Rectangle(Me.Width - cornerDiameter, 0, cornerDiameter, cornerDiameter), -90, 90)
+        path.AddLine(Me.Width, cornerDiameter, Me.Width, Me.Height - cornerDiameter)
+        path.AddArc(New Rectangle(Me.Width - cornerDiameter, Me.Height - cornerDiameter, cornerDiameter, cornerDiameter), 0, 90)
+        path.AddLine(Me.Width - cornerDiameter, Me.Height, cornerDiameter, Me.Height)
+        path.AddArc(New Rectangle(0, Me.Height - cornerDiameter, cornerDiameter, cornerDiameter), 90, 90)
         path.CloseFigure()
         ' The region is fixed to the current size and has to be rebuilt if the form is resized.
         Dim oldRegion As Region = Me.Region
